@@ -24,7 +24,7 @@ Public Class CompressionDécompression
 
         'Compression du fichier Logiciels.exe
         Using zip1 As ZipFile = New ZipFile()
-            NomFichier = "U:\AGIWW\LOGICIEL.VALLELOR"
+            NomFichier = "U:\AGIW\LOGICIEL.VALLELOR"
 
             zip1.AddDirectory(NomFichier, System.IO.Path.GetFileName(NomFichier))
             zip1.Comment = "Fichiers compressés auto-extractibles."

@@ -25,15 +25,15 @@ Public Class Installation
             'Ajout des fichiers à télécharger
             Dim Fichiers = frmTélécharge.txtFilesToDownload.Text
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += "Https://www.editeur-compta.example/maj/Installe/version.txt"
+            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "version.txt"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += "Https://www.editeur-compta.example/maj/Installe/Fichiers.exe"
+            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "Fichiers.exe"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += "Https://www.editeur-compta.example/maj/Installe/Aides.exe"
+            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "Aides.exe"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += "Https://www.editeur-compta.example/maj/Installe/Logiciel.exe"
+            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "Logiciel.exe"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += "Https://www.editeur-compta.example/maj/Installe/9999.exe"
+            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "9999.exe"
             Fichiers = frmTélécharge.txtFilesToDownload.Text
             frmTélécharge.BtnStart_click(Déclaration, e)
             frmTélécharge.Close()
