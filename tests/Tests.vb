@@ -1,9 +1,3 @@
-Imports System.Configuration
-Imports System.IO
-Imports Ionic.Zip
-Imports Microsoft.VisualBasic.FileIO
-Imports Xunit
-
 'Chaque travail passe par la fenêtre principale, comme au démarrage du programme
 Public Class Tests
     Private ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"

@@ -24,16 +24,17 @@ Public Class Installation
 
             'Ajout des fichiers à télécharger
             Dim Fichiers = frmTélécharge.txtFilesToDownload.Text
+            Dim Serveur As String = ConfigurationManager.AppSettings("ServeurMaj")
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "version.txt"
+            frmTélécharge.txtFilesToDownload.Text += Serveur & "version.txt"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "Fichiers.exe"
+            frmTélécharge.txtFilesToDownload.Text += Serveur & "Fichiers.exe"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "Aides.exe"
+            frmTélécharge.txtFilesToDownload.Text += Serveur & "Aides.exe"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "Logiciel.exe"
+            frmTélécharge.txtFilesToDownload.Text += Serveur & "Logiciel.exe"
             frmTélécharge.txtFilesToDownload.Text += vbCr
-            frmTélécharge.txtFilesToDownload.Text += ConfigurationManager.AppSettings("ServeurMaj") & "9999.exe"
+            frmTélécharge.txtFilesToDownload.Text += Serveur & "9999.exe"
             Fichiers = frmTélécharge.txtFilesToDownload.Text
             frmTélécharge.BtnStart_click(Déclaration, e)
             frmTélécharge.Close()
