@@ -10,19 +10,19 @@ Public Class Tests
     End Sub
 
     'Le serveur de mise à jour est le dossier (file:///) que nomme App.config
-    Private Sub Installer()
+    Private Sub Installer(Lecteur As String)
         Dim Serveur = New Uri(ConfigurationManager.AppSettings("ServeurMaj")).LocalPath
         Directory.CreateDirectory(Serveur)
         For Each Fichier In Fichiers
             File.WriteAllText(Serveur & Fichier, "contenu " & Fichier)
         Next
-        Fenêtre.txtLecteur.Text = Dossier
+        Fenêtre.txtLecteur.Text = Lecteur
         Fenêtre.BtnInstaller.PerformClick()
     End Sub
 
     <Fact>
     Public Sub Installe_TéléchargeLesCinqFichiers()
-        Installer()
+        Installer(Dossier)
         For Each Fichier In Fichiers
             Assert.Equal("contenu " & Fichier, File.ReadAllText(Dossier & "AGIW\" & Fichier))
         Next
@@ -31,13 +31,23 @@ Public Class Tests
 
     <Fact>
     Public Sub Raccourci_ÉcritMajBatEtLeRaccourci()
-        Installer()
+        Installer(Dossier)
         Dim Logiciel = Dossier & "AGIW\LOGICIEL.VALLELOR\PGIAGI.EXE"
         Assert.Equal({"echo off", "xcopy " & Dossier & "AGIW\PGIAGI.EXE " & Logiciel & " /y", Mid(Dossier, 1, 2), "CD\AGIW\9999.VALLELOR", Logiciel},
                      File.ReadAllLines(Dossier & "AGIW\maj.bat"))
         Dim Raccourci = File.ReadAllLines(SpecialDirectories.Desktop & "\Logiciels VALLELOR.lnk")
         Assert.Equal(Logiciel, Raccourci(0))
         Assert.Equal(Dossier & "AGIW\9999.vallelor", Raccourci(3))
+    End Sub
+
+    'Sans lecteur, fichiers, maj.bat et raccourci vont sur le lecteur du dossier des programmes
+    <Fact>
+    Public Sub Installe_SansLecteur_InstalleSurLeLecteurDesProgrammes()
+        Dim Lecteur = Path.GetPathRoot(SpecialDirectories.Programs)
+        Installer("")
+        Assert.True(File.Exists(Lecteur & "AGIW\version.txt"))
+        Assert.True(File.Exists(Lecteur & "AGIW\maj.bat"))
+        Assert.Equal(Lecteur & "AGIW\LOGICIEL.VALLELOR\PGIAGI.EXE", File.ReadAllLines(SpecialDirectories.Desktop & "\Logiciels VALLELOR.lnk")(0))
     End Sub
 
     <Fact>
