@@ -24,7 +24,6 @@ Public Class Installation
             FrmMain.ToolStripProgressBar1.Value = 10
 
             'Ajout des fichiers à télécharger
-            Dim Fichiers = frmTélécharge.txtFilesToDownload.Text
             Dim Serveur As String = ConfigurationManager.AppSettings("ServeurMaj")
             frmTélécharge.txtFilesToDownload.Text += vbCr
             frmTélécharge.txtFilesToDownload.Text += Serveur & "version.txt"
@@ -36,7 +35,6 @@ Public Class Installation
             frmTélécharge.txtFilesToDownload.Text += Serveur & "Logiciel.exe"
             frmTélécharge.txtFilesToDownload.Text += vbCr
             frmTélécharge.txtFilesToDownload.Text += Serveur & "9999.exe"
-            Fichiers = frmTélécharge.txtFilesToDownload.Text
             frmTélécharge.BtnStart_click(Déclaration, e)
             frmTélécharge.Close()
         Else
@@ -48,7 +46,6 @@ Public Class Installation
     Public Shared Sub Raccourci()
         Try
             'd) Raccourci
-            Dim WorkingDirectory As String = Nothing
             Using FICHIER_batch As System.IO.StreamWriter = New System.IO.StreamWriter(lecteurParDéfautVALLELOR & "AGIW\maj.bat")
                 FICHIER_batch.WriteLine("echo off")
                 FICHIER_batch.WriteLine("xcopy " + lecteurParDéfautVALLELOR & "AGIW\PGIAGI.EXE" + " " & lecteurParDéfautVALLELOR & "AGIW\LOGICIEL.VALLELOR\PGIAGI.EXE /y")
