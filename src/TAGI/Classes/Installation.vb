@@ -8,7 +8,7 @@ Public Class Installation
 
         Dim Répertoire As String = lecteurParDéfautVALLELOR
         If Répertoire = "" Then
-            Répertoire = My.Computer.FileSystem.GetDriveInfo((Mid(My.Computer.FileSystem.SpecialDirectories.Programs.ToString, 1, 4))).ToString
+            Répertoire = My.Computer.FileSystem.GetDriveInfo(Mid(My.Computer.FileSystem.SpecialDirectories.Programs, 1, 4)).ToString
             lecteurParDéfautVALLELOR = Répertoire
         End If
         Répertoire = Répertoire & "AGIW\"
