@@ -45,7 +45,6 @@ Public Class Installation
     End Sub
     Public Shared Sub Raccourci()
         Try
-            'd) Raccourci
             Using FICHIER_batch As System.IO.StreamWriter = New System.IO.StreamWriter(lecteurParDéfautVALLELOR & "AGIW\maj.bat")
                 FICHIER_batch.WriteLine("echo off")
                 FICHIER_batch.WriteLine("xcopy " + lecteurParDéfautVALLELOR & "AGIW\PGIAGI.EXE" + " " & lecteurParDéfautVALLELOR & "AGIW\LOGICIEL.VALLELOR\PGIAGI.EXE /y")
